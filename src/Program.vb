@@ -1,0 +1,5 @@
+Public Module Program
+    Sub Main()
+        Windows.UI.Xaml.Application.Start(Function(p) New App())
+    End Sub
+End Module
