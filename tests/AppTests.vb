@@ -21,10 +21,10 @@ Public Class AppTests
     <Fact>
     Public Sub SecondLaunchKeepsFrameAndPage()
         Program.Main()
-        Dim frame = Window.Current.Content, page = DirectCast(frame, Frame).Content
+        Dim frame = DirectCast(Window.Current.Content, Frame), page = frame.Content
         Application.Current.Launch("again")
         Assert.Same(frame, Window.Current.Content)
-        Assert.Same(page, DirectCast(frame, Frame).Content)
+        Assert.Same(page, frame.Content)
     End Sub
 
     <Fact>
