@@ -88,8 +88,8 @@ Namespace Windows.UI.Xaml
         Protected Overridable Sub OnLaunched(e As LaunchActivatedEventArgs)
         End Sub
 
+        ''' <summary>App.xaml names no controls, so there is nothing to build.</summary>
         Protected Sub InitializeComponent()
-            Markup.Load(Me)
         End Sub
     End Class
 
